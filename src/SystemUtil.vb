@@ -153,9 +153,9 @@ Public Class SystemUtil
             '値の追加
             'レジストリキーの名前 == 実行ファイル名
             Dim str As String = System.Windows.Forms.Application.ExecutablePath
-            ' LastIndexOf returns -1 when there is no backslash, and Substring(0) then keeps the
-            ' whole string.
-            Dim nfindStart As Integer = str.LastIndexOf("\")
+            ' LastIndexOf returns -1 when there is no path separator ("\" on Windows), and
+            ' Substring(0) then keeps the whole string.
+            Dim nfindStart As Integer = str.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
             str = str.Substring(nfindStart + 1)
             regKey.SetValue(str, value)
             If IsDevelopmentPC() Then
