@@ -17,8 +17,9 @@ Public Class Program
             Case "setreg"
                 Console.WriteLine("SetReg: " & If(args.Length > 1, SystemUtil.SetReg(CInt(args(1))), SystemUtil.SetReg()))
             Case "toollist"
-                ToolListUtil.WriteToolListFilePath(args(1) = "on")
-                Console.WriteLine("WriteToolListFilePath(" & (args(1) = "on") & ") done")
+                Dim flg As Boolean = args(1) = "on"
+                ToolListUtil.WriteToolListFilePath(flg)
+                Console.WriteLine("WriteToolListFilePath(" & flg & ") done")
             Case "check"
                 Dim value As Integer
                 Dim result As Boolean
