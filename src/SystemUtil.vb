@@ -7,13 +7,13 @@ Public Class SystemUtil
 
     Friend Shared Function GetUserDomainName() As String
         Dim computerName As String = System.Environment.UserDomainName
-        If ReplaceCheckName(computerName, "PC名") = False Then Return False
+        If ReplaceCheckName(computerName, "PC名") = False Then Return Nothing
         Return computerName
     End Function
 
     Friend Shared Function GetNinsyouUserName() As String
         Dim PCUserName As String = System.Environment.UserName
-        If ReplaceCheckName(PCUserName, "PCユーザー名") = False Then Return False
+        If ReplaceCheckName(PCUserName, "PCユーザー名") = False Then Return Nothing
         Return PCUserName
     End Function
 

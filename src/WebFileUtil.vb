@@ -53,13 +53,13 @@ Public Class WebFileUtil
                 WebRequest.DefaultWebProxy = Nothing
                 Application.DoEvents()
 
-                Dim wc As New WebClient()
-                Application.DoEvents()
-                wc.Proxy = Nothing 'プロクシ削除（7秒短縮による）
-                Application.DoEvents()
-                wc.DownloadFile(strWebUrl, strLocalFilePath) 'ダウンロード
-                Application.DoEvents()
-                wc.Dispose()
+                Using wc As New WebClient()
+                    Application.DoEvents()
+                    wc.Proxy = Nothing 'プロクシ削除（7秒短縮による）
+                    Application.DoEvents()
+                    wc.DownloadFile(strWebUrl, strLocalFilePath) 'ダウンロード
+                    Application.DoEvents()
+                End Using
             Else
                 ' No credentials, no progress UI, a 10000 ms timeout, and an existing file is
                 ' overwritten.

@@ -63,7 +63,7 @@ Public Class WebUtil
         ' missing document go to DebugUtil.
         Try
             Dim elementCollection As mshtml.IHTMLElementCollection
-            Dim iHTMLFrameElement As mshtml.HTMLFrameElement
+            Dim iHTMLFrameElement As mshtml.IHTMLFrameBase
             Dim doc As mshtml.HTMLDocument
 
             elementCollection = Nothing

@@ -11,7 +11,8 @@ Namespace mshtml
         Inherits IEnumerable
     End Interface
 
-    Public Interface HTMLFrameElement
+    ''' <summary>Both frame and iframe elements have it.</summary>
+    Public Interface IHTMLFrameBase
         Property src() As String
     End Interface
 
