@@ -8,16 +8,16 @@ Public Class ToolListUtil
         ' When flg is True, this exe is moved to the end of the list; when False, it is removed.
         ' Nothing is written if no list path is registered.
         Try
-            Dim tooListPath As String = GetToolListFilePath()
-            If Not String.IsNullOrEmpty(tooListPath) Then
+            Dim toolListPath As String = GetToolListFilePath()
+            If Not String.IsNullOrEmpty(toolListPath) Then
                 Dim strAll As String = ""
-                If System.IO.File.Exists(tooListPath) Then strAll = System.IO.File.ReadAllText(tooListPath, MainClass.TEXT_ENCODING).Trim & vbCrLf
+                If System.IO.File.Exists(toolListPath) Then strAll = System.IO.File.ReadAllText(toolListPath, MainClass.TEXT_ENCODING).Trim & vbCrLf
                 ' Only entries followed by CRLF match. The Trim plus vbCrLf above guarantees that
                 ' the last line has one too.
                 If strAll.Contains(Application.ExecutablePath & vbCrLf) Then strAll = strAll.Replace(Application.ExecutablePath & vbCrLf, "")
                 ' Both statements after the colon run only when flg is True.
                 If flg Then strAll &= Application.ExecutablePath : strAll = strAll.Trim & vbCrLf
-                System.IO.File.WriteAllText(tooListPath, strAll, MainClass.TEXT_ENCODING)
+                System.IO.File.WriteAllText(toolListPath, strAll, MainClass.TEXT_ENCODING)
             End If
         Catch ex As Exception
             DebugUtil.CatchException(ex, False)
