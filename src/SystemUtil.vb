@@ -60,7 +60,6 @@ Public Class SystemUtil
 
     ''' <summary>CPU情報</summary>
     Friend Shared Function GetProcessorText() As String
-        Dim ProcessorCount As String = System.Environment.ProcessorCount
         Dim NUMBER_OF_PROCESSORS As String = System.Environment.GetEnvironmentVariable("NUMBER_OF_PROCESSORS")
         Dim PROCESSOR_ARCHITECTURE As String = System.Environment.GetEnvironmentVariable("PROCESSOR_ARCHITECTURE")
         Dim PROCESSOR_IDENTIFIER As String = System.Environment.GetEnvironmentVariable("PROCESSOR_IDENTIFIER")
