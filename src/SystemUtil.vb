@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports System.Management
 Imports System.Text
 Imports Microsoft.Win32

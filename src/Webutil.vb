@@ -1,6 +1,5 @@
 Imports System.Text.RegularExpressions
 Imports System.Runtime.InteropServices
-Imports System.Runtime.Remoting.Messaging
 Imports Microsoft.VisualBasic
 Imports mshtml
 
